@@ -824,7 +824,7 @@ Public Class Form1
 
             Dr = Com.ExecuteReader()
             Dr.Read()
-            bh = Dr("bh")
+            bh = Dr("bh") & ""
 
 
             If bh = Nothing Then
