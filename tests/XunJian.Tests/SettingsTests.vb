@@ -11,12 +11,28 @@ Public Class SettingsTests
     End Sub
 
     <Fact>
+    Public Sub TheWindowShowsThisPcAndTheDepartmentsOfTheIni()
+        File.WriteAllText(FormDriver.IniFile, "[Result]" & vbLf & "BM=行政部,资讯科,请选择部门" & vbLf)
+        Using driver As New FormDriver()
+            Assert.Equal(Net.Dns.GetHostEntry(Net.Dns.GetHostName()).HostName, driver.Text("TextBox1"))
+            Assert.Equal(Environment.UserName, driver.Text("TextBox8"))
+            Assert.NotEmpty(driver.Text("TextBox7"))
+            Assert.Equal("False", driver.Text("TextBox20"))
+            Dim departments As ComboBox = driver.Find(Of ComboBox)("ComboBox1")
+            Assert.Equal({"行政部", "资讯科", "请选择部门"}, departments.Items.Cast(Of String)())
+            Assert.Equal("请选择部门", departments.Text)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SavedSettingsComeBackOnTheNextStartWithThePasswordEncrypted()
         Using driver As New FormDriver()
             driver.TypeSettings("127.0.0.1,1", "XJTEST", "inspector", "s3cret!")
             driver.Save()
+            Assert.Contains("配置设置已经成功！！！！", driver.Messages)
         End Using
         Dim ini As String = File.ReadAllText(FormDriver.IniFile)
+        Assert.Contains("BM=总经办,财务部,银库房,", ini)
         Assert.Contains("ServerStr=127.0.0.1,1", ini)
         Assert.DoesNotContain("s3cret!", ini)
         Assert.Matches("PwdStr=[A-Za-z0-9+/]+=*", ini)
