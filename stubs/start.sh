@@ -6,8 +6,8 @@
 # and stops when the window closes.
 set -e
 here=$(cd "$(dirname "$0")" && pwd)
-dotnet build "$here/../src/XunJian.vbproj" -v q -nologo
-dotnet build "$here/SqlServer/SqlServer.vbproj" -v q -nologo
+dotnet build "$here/../src/XunJian.vbproj" -v q -nologo -clp:ErrorsOnly
+dotnet build "$here/SqlServer/SqlServer.vbproj" -v q -nologo -clp:ErrorsOnly
 scratch=$(mktemp -d)
 cp -r "$here/registry/." "$scratch/"
 mono "$here/SqlServer/bin/Debug/net48/SqlServer.exe" -port 1433 -data "$HOME/.xunjian-sqlserver" -login sa -password 'XunJian#2026' &
