@@ -130,6 +130,7 @@ int WritePrivateProfileStringA(const char *section, const char *key, char *value
 #define EMIT(text) do { size_t l = strlen(text); \
         while (len + l + 1 > cap) out = realloc(out, cap *= 2); \
         memcpy(out + len, text, l); len += l; out[len] = '\0'; } while (0)
+#define EMIT_ENTRY() do { EMIT(key); EMIT("="); EMIT(value); EMIT("\n"); written = 1; } while (0)
     out[0] = '\0';
     if (f) {
         while (fgets(line, sizeof line, f)) {
@@ -137,14 +138,11 @@ int WritePrivateProfileStringA(const char *section, const char *key, char *value
             if (is_section(line, section, &header)) {
                 in_section = found_section = 1;
             } else if (header) {
-                if (in_section && !written) {
-                    EMIT(key); EMIT("="); EMIT(value); EMIT("\n");
-                    written = 1;
-                }
+                if (in_section && !written)
+                    EMIT_ENTRY();
                 in_section = 0;
             } else if (in_section && !written && is_key(line, key, buf, sizeof buf, &old)) {
-                EMIT(key); EMIT("="); EMIT(value); EMIT("\n");
-                written = 1;
+                EMIT_ENTRY();
                 continue;
             }
             EMIT(line); EMIT("\n");
@@ -154,9 +152,8 @@ int WritePrivateProfileStringA(const char *section, const char *key, char *value
     if (!found_section) {
         EMIT("["); EMIT(section); EMIT("]\n");
     }
-    if (!written) {
-        EMIT(key); EMIT("="); EMIT(value); EMIT("\n");
-    }
+    if (!written)
+        EMIT_ENTRY();
     f = fopen(path, "w");
     free(path);
     int ok = f != NULL && fwrite(out, 1, len, f) == len;

@@ -49,6 +49,7 @@ Friend NotInheritable Class FormDriver
         ' as when XunJian.exe is started, rather than the test host's.
         mono_runtime_set_main_args(1, {Path.Combine(Folder, "XunJian.exe")})
         Dim registry As String = Path.Combine(Path.GetTempPath(), "xunjian-tests-" & Guid.NewGuid().ToString("N"))
+        Directory.CreateDirectory(registry)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", registry)
         Environment.SetEnvironmentVariable("WMI_REPOSITORY", Path.Combine(registry, "repository.mof"))
     End Sub
@@ -56,7 +57,6 @@ Friend NotInheritable Class FormDriver
     ''' <summary>The shipped settings file, the tests' WMI repository and registry, as a new PC has them.</summary>
     Public Shared Sub Reset()
         File.Copy(Path.Combine(Folder, "shipped XJ.ini"), IniFile, True)
-        Directory.CreateDirectory(Path.GetDirectoryName(Environment.GetEnvironmentVariable("WMI_REPOSITORY")))
         File.WriteAllText(Environment.GetEnvironmentVariable("WMI_REPOSITORY"), Repository)
         Registry.LocalMachine.DeleteSubKeyTree("SOFTWARE", False)
         Registry.LocalMachine.CreateSubKey("HARDWARE\DESCRIPTION\System\CentralProcessor\0").SetValue("ProcessorNameString", "Intel(R) Core(TM) i5-6500 CPU @ 3.20GHz")
@@ -68,7 +68,7 @@ Friend NotInheritable Class FormDriver
         Registry.LocalMachine.CreateSubKey(UninstallKey & "\nameless").SetValue("SystemComponent", 1)
     End Sub
 
-    Public Shared Sub Software(key As String, name As String)
+    Private Shared Sub Software(key As String, name As String)
         Registry.LocalMachine.CreateSubKey(UninstallKey & "\" & key).SetValue("Displayname", name)
     End Sub
 
