@@ -430,9 +430,9 @@ Partial Class Form1
         Me.Panel1.Controls.Add(Me.GroupBox3)
         Me.Panel1.Controls.Add(Me.GroupBox2)
         Me.Panel1.Controls.Add(Me.GroupBox1)
-        Me.Panel1.Location = New System.Drawing.Point(440, 85)
+        Me.Panel1.Location = New System.Drawing.Point(440, 55)
         Me.Panel1.Name = "Panel1"
-        Me.Panel1.Size = New System.Drawing.Size(320, 394)
+        Me.Panel1.Size = New System.Drawing.Size(320, 490)
         Me.Panel1.TabIndex = 36
         Me.Panel1.Visible = False
         '

@@ -22,7 +22,7 @@ Public Class Form1
         On Error Resume Next
         ComboBox1.DropDownStyle = ComboBoxStyle.DropDownList
         ComboBox1.Text = "请选择部门"
-        ' The host name here comes from a DNS lookup, while rjb, yjb and getSoftwareList call
+        ' The host name here comes from a DNS lookup, while rjb and getSoftwareList call
         ' Dns.GetHostName directly.
         Dim MyHost As System.Net.IPHostEntry = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName)
         TextBox1.Text = MyHost.HostName.ToString
@@ -129,6 +129,7 @@ Public Class Form1
 
                 Else
                 End If
+                subKey.Close()
 
 
             Next
@@ -161,6 +162,7 @@ Public Class Form1
 
                 Else
                 End If
+                subKey.Close()
             Next
 
 
@@ -191,6 +193,7 @@ Public Class Form1
 
                 Else
                 End If
+                subKey.Close()
             Next
 
 
@@ -369,7 +372,7 @@ Public Class Form1
             Dim lpSubKey As String = "SYSTEM\CurrentControlSet\Services\USBSTOR"
             Dim lpRegValueName As String = "Start"
             Dim newObj1 As RegistryKey ''新对象
-            newObj1 = USBOpen.OpenSubKey(lpSubKey, True)  ' 获取注册表位置
+            newObj1 = USBOpen.OpenSubKey(lpSubKey)  ' 获取注册表位置
 
             usb2 = newObj1.GetValue(lpRegValueName)    '获取注册表项目值
 
@@ -388,8 +391,8 @@ Public Class Form1
 
 
         Catch ex As Exception
-            ' The exception is rethrown, so a missing USBSTOR key or lack of write access under
-            ' HKLM stops open() here, and CDROW, BaseBoard, mac and getSoftwareList do not run.
+            ' The exception is rethrown, so a missing USBSTOR key stops open() here, and CDROW,
+            ' BaseBoard, mac and getSoftwareList do not run.
             Throw ex
         End Try
 
@@ -741,14 +744,14 @@ Public Class Form1
             End If
 
             If CDbl(Label23.Text) = 1 Then
-                Dim strSql As String = "INSERT INTO " & TextBox16.Text & " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14)"
+                Dim strSql As String = "INSERT INTO " & TextBox16.Text & " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14,@p15,@p16,@p17)"
                 cmd = New SqlCommand(strSql, con)
-                AddValues(cmd, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"))
+                AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
                 cmd.ExecuteNonQuery()
             ElseIf CDbl(Label23.Text) > 1 Then
-                Dim strSql2 As String = "update " & TextBox16.Text & " set pcnames=@p0,Xt='0',PCWORKER=@p1,IP=@p2,CPU=@p3,NC=@p4,XSQ=@p5,YP=@p6,XK=@p7,USB=@p8,CDROM=@p9,MAC=@p10,COM=@p11,RQU=@p12,RQ=@p13 where pcnames=@p14"
+                Dim strSql2 As String = "update " & TextBox16.Text & " set pcnames=@p0,Xt=@p15,PCWORKER=@p1,IP=@p2,CPU=@p3,NC=@p4,XSQ=@p5,YP=@p6,XK=@p7,USB=@p8,CDROM=@p9,MAC=@p10,COM=@p11,Bz=@p12,RQ=@p13 where pcnames=@p14"
                 cmd = New SqlCommand(strSql2, con)
-                AddValues(cmd, TextBox1.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), TextBox1.Text)
+                AddValues(cmd, TextBox1.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), TextBox1.Text, TextBox7.Text)
                 cmd.ExecuteNonQuery()
             End If
 
@@ -769,7 +772,7 @@ Public Class Form1
         Dim dr As SqlDataReader = Nothing
         Dim con As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
-        Dim cmd2 As SqlCommand = Nothing
+        Dim cmd2 As New SqlCommand
         '用SqlConnection生成一个连接实例  
         con = New SqlConnection(cnStr)
         Dim dt As New DataTable
@@ -781,10 +784,10 @@ Public Class Form1
             con.Open()
         End If
 
-        Dim _sql As String = "select * from " & TextBox16.Text & "," & TextBox16.Text & " where RQ=" & Format(Now, "yyyy-MM-dd") & " and PCNames=@p0"
+        Dim _sql As String = "select * from " & TextBox16.Text & " where RQ=@p1 and PCNames=@p0"
         cmd2.CommandText = _sql
         cmd2.Connection = con
-        AddValues(cmd2, TextBox1.Text)
+        AddValues(cmd2, TextBox1.Text, Format(Now, "yyyy-MM-dd"))
         da.SelectCommand = cmd2
         dt.Clear()
         da.Fill(dt)
@@ -808,12 +811,13 @@ Public Class Form1
 
     End Sub
     Sub one4() '更新获取编号
+        Dim ucon As SqlConnection = Nothing
         Try
             Dim strCnn As String, Com As New SqlCommand, Cmd As SqlCommand = Nothing
             Dim MyDa As New SqlDataAdapter, Dr As SqlDataReader, myTable As New DataTable
             Dim strSql, strSql1 As String
             strCnn = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-            Dim ucon As New SqlConnection(strCnn)
+            ucon = New SqlConnection(strCnn)
             ucon.Open()
             ' MAX on a string column compares text, not numbers. It finds the latest number only
             ' while every number after "XSJ" has the same width, like the five digits seeded
@@ -853,6 +857,7 @@ Public Class Form1
 
             Stat = True
         Catch
+            If ucon IsNot Nothing Then ucon.Close()
             Stat = False
         End Try
 
@@ -902,13 +907,17 @@ Public Class Form1
         Next
     End Sub
 
+    Private Function SqlText(value As Object) As String
+        Return Replace(value & "", "'", "''")
+    End Function
+
     Sub rjb() '软件 日期
 
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
         myConn = New SqlClient.SqlConnection(cnStr)
-        myConn.Open()
 
         Try         '建立与数据库连接.
+            myConn.Open()
             Dim sqlstring1 As String
 
             ' The delete happens first so a repeated upload under the same number replaces the
@@ -931,6 +940,7 @@ Public Class Form1
             myConn.Close()
             MsgBox("上传《软件信息》成功")
         Catch
+            myConn.Close()
             MsgBox("上传《软件信息》失败")
         End Try
 
@@ -955,7 +965,7 @@ Public Class Form1
             ' again under the same number replaces this machine's row instead of adding a second
             ' one.
             cmd = New SqlCommand(str11, con)
-            AddValues(cmd, bh, System.Net.Dns.GetHostName)
+            AddValues(cmd, bh, TextBox1.Text)
             cmd.ExecuteNonQuery()
 
             '后新增
@@ -972,6 +982,7 @@ Public Class Form1
 
             MsgBox("上传《硬件信息》成功")
         Catch
+            con.Close()
             MsgBox("上传《硬件信息》失败")
         End Try
 
@@ -1073,12 +1084,12 @@ Public Class Form1
             sw.Close()
         End If
         Dim sw2 As StreamWriter = File.AppendText(strPath)
-        ' Values are joined into the SQL text with single quotes. The file is appended to, so it
-        ' can hold several runs.
-        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & ComboBox1.Text & "','" & TextBox1.Text & "','" & TextBox7.Text & "','" & TextBox8.Text & "','" & TextBox2.Text & "','" & TextBox3.Text.ToString & "','" & TextBox22.Text & "','" & TextBox4.Text & "','" & TextBox5.Text & "','" & TextBox6.Text & "','" & TextBox9.Text & "','" & TextBox10.Text & "','" & TextBox17.Text & "','" & TextBox19.Text & "','" & TextBox20.Text & "','" & TextBox21.Text & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
+        ' Values are joined into the SQL text with single quotes, each quote in a value doubled.
+        ' The file is appended to, so it can hold several runs.
+        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & SqlText(ComboBox1.Text) & "','" & SqlText(TextBox1.Text) & "','" & SqlText(TextBox7.Text) & "','" & SqlText(TextBox8.Text) & "','" & SqlText(TextBox2.Text) & "','" & SqlText(TextBox3.Text.ToString) & "','" & SqlText(TextBox22.Text) & "','" & SqlText(TextBox4.Text) & "','" & SqlText(TextBox5.Text) & "','" & SqlText(TextBox6.Text) & "','" & SqlText(TextBox9.Text) & "','" & SqlText(TextBox10.Text) & "','" & SqlText(TextBox17.Text) & "','" & SqlText(TextBox19.Text) & "','" & SqlText(TextBox20.Text) & "','" & SqlText(TextBox21.Text) & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
         sw2.WriteLine(ss)
         For i = 0 To DataGridView1.Rows.Count - 1
-            Dim ss2 As Object = "insert into " & TextBox15.Text & " VALUES('" & DataGridView1.Rows(i).Cells(0).Value & "','" & System.Net.Dns.GetHostName & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
+            Dim ss2 As Object = "insert into " & TextBox15.Text & " VALUES('" & SqlText(DataGridView1.Rows(i).Cells(0).Value) & "','" & System.Net.Dns.GetHostName & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
             sw2.WriteLine(ss2)
         Next
         sw2.Flush()

@@ -65,6 +65,7 @@ Public Class InspectionTests
 
     <Fact>
     Public Sub OfflineExportAppendsTheInsertsToTheHostsSqlFileOnceADepartmentIsChosen()
+        Registry.LocalMachine.CreateSubKey(FormDriver.UninstallKey & "\c-reader").SetValue("Displayname", "Carol's Reader")
         Using driver As New FormDriver()
             Dim host As String = driver.Text("TextBox1")
             Dim script As String = Path.Combine(FormDriver.Folder, host & ".sql")
@@ -76,13 +77,14 @@ Public Class InspectionTests
             driver.Find(Of ComboBox)("ComboBox1").SelectedItem = "资讯科"
             driver.Click("Button7")
             Dim lines As String() = File.ReadAllLines(script)
-            Assert.Equal(3, lines.Length)
+            Assert.Equal(4, lines.Length)
             Assert.StartsWith("INSERT INTO YJB VALUES('资讯科','" & host & "','", lines(0))
             Assert.Equal(17, Regex.Matches(lines(0), "','").Count)
             Assert.EndsWith("','XSJ99999')", lines(0))
             Dim today As String = Date.Now.ToString("yyyy-MM-dd")
             Assert.Equal("insert into RJB VALUES('Alpha Tool','" & Net.Dns.GetHostName() & "','" & today & "','XSJ99999')", lines(1))
             Assert.StartsWith("insert into RJB VALUES('Beta Editor',", lines(2))
+            Assert.StartsWith("insert into RJB VALUES('Carol''s Reader',", lines(3))
             Assert.EndsWith(host & ".sql导出成功", driver.Text("Label12"))
         End Using
     End Sub

@@ -117,6 +117,7 @@ Public Class OnlineTests
             Assert.True(driver.Find(Of Button)("Button6").Enabled)
         End Using
         Assert.Equal({host, "False"}, _sql.Rows(_database, "select PCName, myValues from JQB").Single())
+        Assert.Equal({"请选择部门", host, "B150M-D3H", "XSJ10001"}, _sql.Rows(_database, "select Bm, PCNames, ZB, Bh from YJB").Single())
         _sql.Rows(_database, "insert into BHB values('XSJ10005','2026-01-01')")
 
         ' A later start takes the highest number and adds none.
@@ -125,6 +126,8 @@ Public Class OnlineTests
             Assert.EndsWith("当前巡检编号：XSJ10005", driver.Form.Text)
         End Using
         Assert.Equal({"XSJ10001", "XSJ10005"}, _sql.Rows(_database, "select Bh from BHB order by Id").Select(Function(row) row(0)))
+        ' Its hardware row is the host's second of the day, which marks the host.
+        Assert.Equal({host, "True"}, _sql.Rows(_database, "select PCName, myValues from JQB").Single())
     End Sub
 
     <Fact>
@@ -144,13 +147,15 @@ Public Class OnlineTests
         Using driver As New FormDriver()
             driver.Click("Button4", "999")
             Assert.Equal("选定部门选项后请重新操作", driver.Messages.Last())
-            Assert.Empty(_sql.Rows(_database, "select * from YJB"))
+            Assert.Empty(_sql.Rows(_database, "select * from YJB where Bm <> '请选择部门'"))
 
             driver.Find(Of ComboBox)("ComboBox1").SelectedItem = "资讯科"
+            ' A fully qualified name, where Dns.GetHostName gives the short one.
+            driver.Type("TextBox1", driver.Text("TextBox1") & ".example.test")
             driver.Click("Button4")
             driver.Click("Button4")
             Assert.Equal({"上传《硬件信息》成功", "上传《软件信息》成功"}, driver.Messages.Skip(driver.Messages.Count - 2))
-            Dim row As String() = _sql.Rows(_database, "select * from YJB").Single()
+            Dim row As String() = _sql.Rows(_database, "select * from YJB where Bm = '资讯科'").Single()
             Assert.Equal({"资讯科", driver.Text("TextBox1"), driver.Text("TextBox7"), driver.Text("TextBox8"), "10.1.2.3,192.168.0.7",
                           "Intel(R)Core(TM)i5-6500CPU@3.20GHz", "B150M-D3H", "12G", "DEL4079", "1397G",
                           "Intel(R) HD Graphics 530,NVIDIA GeForce GT 730", "OK", "TSSTcorp DVD-ROM SH-118BB",

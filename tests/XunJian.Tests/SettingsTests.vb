@@ -70,6 +70,9 @@ Public Class SettingsTests
             driver.Click("Button3", "999")
             Assert.True(panel.Visible)
             Assert.Equal("关闭设置模块", driver.Text("Button3"))
+            ' Every group of the panel, the rename one last, lies within the panel and the window.
+            Assert.True(panel.ClientRectangle.Contains(driver.Find(Of GroupBox)("GroupBox3").Bounds))
+            Assert.True(driver.Form.ClientRectangle.Contains(panel.Bounds))
             driver.Click("Button3")
             Assert.False(panel.Visible)
             driver.Raise("Label10", "OnClick")
