@@ -556,16 +556,17 @@ Public Class Form1
         Timer1.Enabled = False
 
 
-        one4()
+        GetInspectionNumber()
 
-        ' Online order matters: one registers the host, two reads its upload flag into Label24,
-        ' open fills the text boxes, and only then do one2 and one3 upload from those boxes.
+        ' Online order matters: RegisterHost registers the host, ReadUploadFlag reads its upload
+        ' flag into Label24, open fills the text boxes, and only then do UploadHardwareOnStart and
+        ' UpdateUploadFlag upload from those boxes.
         If Stat = True Then
-            one()
-            two()
+            RegisterHost()
+            ReadUploadFlag()
             open()
-            one2()
-            one3()
+            UploadHardwareOnStart()
+            UpdateUploadFlag()
             Button4.Visible = True
             Button7.Visible = False
             Me.Text = "软硬件巡检系统 For 4.0 - - ->>>当前巡检编号：" & bh
@@ -692,7 +693,7 @@ Public Class Form1
         con.Close()
     End Sub
 
-    Sub one() '判断是否第一次运行
+    Sub RegisterHost() '判断是否第一次运行
         On Error Resume Next
         ' This inserts the host into the machine table with myValues 0. On a later run the PCName
         ' key rejects the duplicate, and On Error Resume Next swallows that error.
@@ -725,10 +726,10 @@ Public Class Form1
         End If
 
     End Sub
-    Sub one2() '上传硬件信息
+    Sub UploadHardwareOnStart() '上传硬件信息
         On Error Resume Next
-        ' CBool("0") is False, which equals 0, so this runs when two() found the host not yet
-        ' marked, or on a first run.
+        ' CBool("0") is False, which equals 0, so this runs when ReadUploadFlag() found the host
+        ' not yet marked, or on a first run.
         If CBool(Label24.Text) = 0 Or CDbl(Label23.Text) = 1 Then
             '准备连接字符串  
             Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
@@ -765,7 +766,7 @@ Public Class Form1
     ''' The host's myValues flag is set to 1 or 0 from the row count of today's query. Every step is
     ''' best effort under On Error Resume Next.
     ''' </summary>
-    Sub one3() '更新是否上传
+    Sub UpdateUploadFlag() '更新是否上传
         On Error Resume Next
         '准备连接字符串  
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
@@ -810,7 +811,7 @@ Public Class Form1
 
 
     End Sub
-    Sub one4() '更新获取编号
+    Sub GetInspectionNumber() '更新获取编号
         Dim ucon As SqlConnection = Nothing
         Try
             Dim strCnn As String, Com As New SqlCommand, Cmd As SqlCommand = Nothing
@@ -864,7 +865,7 @@ Public Class Form1
 
     End Sub
 
-    Sub two() '读取检查状态
+    Sub ReadUploadFlag() '读取检查状态
         On Error Resume Next
         ' With Label23 at its designer value of 1, this read is skipped and Label24 keeps "0".
         If Label23.Text <> "1" Then
