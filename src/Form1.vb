@@ -61,13 +61,13 @@ Public Class Form1
     Sub open()
 
         cpu()
-        caption()
+        monitor()
         drive()
 
         video()
         NC()
         usb()
-        CDROW()
+        CDROM()
         BaseBoard()
         mac()
         getSoftwareList()
@@ -286,7 +286,7 @@ Public Class Form1
         osCheck2.Dispose()
 
     End Sub
-    Sub caption() '获取显示器尺寸函数
+    Sub monitor() '获取显示器尺寸函数
         Dim osQ As New SelectQuery("Win32_DesktopMonitor")
         Dim oSearcher As New ManagementObjectSearcher("select * from Win32_DesktopMonitor")
         Dim oInfo As ManagementObject
@@ -391,13 +391,13 @@ Public Class Form1
 
 
         Catch ex As Exception
-            ' The exception is rethrown, so a missing USBSTOR key stops open() here, and CDROW,
+            ' The exception is rethrown, so a missing USBSTOR key stops open() here, and CDROM,
             ' BaseBoard, mac and getSoftwareList do not run.
             Throw ex
         End Try
 
     End Sub
-    Sub CDROW() '获取光驱信息函数
+    Sub CDROM() '获取光驱信息函数
         Dim ss As Integer
 
         Dim searcher As New ManagementObjectSearcher("root\CIMV2", "SELECT * FROM Win32_CDROMDrive")
