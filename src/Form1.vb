@@ -9,12 +9,12 @@ Public Class Form1
     Dim myAdpt As SqlDataAdapter
     Dim myBuilder As SqlCommandBuilder
     Dim dbSet As DataSet
-    Dim p1 As String = "CHANGE_ME_PASSPHRASE"
-    Dim p2 As String = "PLACEHOLDER_IV16"
+    Dim passPhrase As String = "CHANGE_ME_PASSPHRASE"
+    Dim initVector As String = "PLACEHOLDER_IV16"
     Dim pwdset As Integer
     Dim pwdtype As Boolean = False
-    Dim usb1 As String
-    Dim usb2 As String
+    Dim usbStatus As String
+    Dim usbStorStart As String
     Dim bh As String
     Dim Stat As Boolean
 
@@ -37,10 +37,10 @@ Public Class Form1
         TextBox11.Text = GetINI("Result", "ServerStr", "", strIniFile)
         TextBox14.Text = GetINI("Result", "DataBaseStr", "", strIniFile)
         TextBox12.Text = GetINI("Result", "IdStr", "", strIniFile)
-        ' Both values are stored encrypted with the p1/p2 pair. Button9 and Button12 encrypt with
-        ' the same pair, so changing either one makes existing ini values unreadable.
-        TextBox13.Text = pwd.RijndaelEnhanced.Decryption(GetINI("Result", "PwdStr", "", strIniFile), p1, p2)
-        TextBox24.Text = pwd.RijndaelEnhanced.Decryption(GetINI("Result", "PwdSet", "", strIniFile), p1, p2)
+        ' Both values are stored encrypted with the passPhrase/initVector pair. Button9 and Button12
+        ' encrypt with the same pair, so changing either one makes existing ini values unreadable.
+        TextBox13.Text = pwd.RijndaelEnhanced.Decryption(GetINI("Result", "PwdStr", "", strIniFile), passPhrase, initVector)
+        TextBox24.Text = pwd.RijndaelEnhanced.Decryption(GetINI("Result", "PwdSet", "", strIniFile), passPhrase, initVector)
         ' An empty stored value leaves the unlock code at 999. A stored value must be numeric to
         ' convert to Integer, and On Error Resume Next skips the assignment if it is not.
         If TextBox24.Text.Length > 0 Then pwdset = TextBox24.Text Else pwdset = 999
@@ -358,9 +358,9 @@ Public Class Form1
             Dim serach As New ManagementObjectSearcher("select * from  win32_USBCONTROLLER")  '检查USB控制
 
             For Each usb In serach.Get
-                usb1 = usb("status").ToString
+                usbStatus = usb("status").ToString
 
-                TextBox10.Text = usb1
+                TextBox10.Text = usbStatus
 
             Next
 
@@ -374,14 +374,14 @@ Public Class Form1
             Dim newObj1 As RegistryKey ''新对象
             newObj1 = USBOpen.OpenSubKey(lpSubKey)  ' 获取注册表位置
 
-            usb2 = newObj1.GetValue(lpRegValueName)    '获取注册表项目值
+            usbStorStart = newObj1.GetValue(lpRegValueName)    '获取注册表项目值
 
 
             newObj1.Close()
 
             ' For the USBSTOR service, Start 3 means demand start (storage enabled) and 4 means
             ' disabled. Any value other than 3 shows "NO", even when the controller status is OK.
-            If usb2 = 3 Then
+            If usbStorStart = 3 Then
 
             Else
 
@@ -1128,7 +1128,7 @@ Public Class Form1
                 WriteINI("Result", "ServerStr", TextBox11.Text, strIniFile)
                 WriteINI("Result", "DataBaseStr", TextBox14.Text, strIniFile)
                 WriteINI("Result", "IdStr", TextBox12.Text, strIniFile)
-                WriteINI("Result", "PwdStr", pwd.RijndaelEnhanced.Encryption(TextBox13.Text, p1, p2), strIniFile)
+                WriteINI("Result", "PwdStr", pwd.RijndaelEnhanced.Encryption(TextBox13.Text, passPhrase, initVector), strIniFile)
 
                 Dim cc As String
                 ' With no departments, the initial 1 is what gets written to BM.
@@ -1165,7 +1165,7 @@ Public Class Form1
             ' 设置注册表项目值
             newObj1.SetValue(lpRegValueName, 3)
             newObj1.Close()
-            If usb1 = "OK" Then
+            If usbStatus = "OK" Then
                 TextBox10.Text = "OK"
                 Label12.Text = "已开启USB读取权限"
             Else
@@ -1236,7 +1236,7 @@ Public Class Form1
         Dim strIniFile As String = Application.StartupPath & "\Set XJ.ini"
 
         ' Only the ini changes; pwdset in memory keeps its old value until the next start.
-        WriteINI("Result", "PwdSet", pwd.RijndaelEnhanced.Encryption(TextBox24.Text, p1, p2), strIniFile)
+        WriteINI("Result", "PwdSet", pwd.RijndaelEnhanced.Encryption(TextBox24.Text, passPhrase, initVector), strIniFile)
     End Sub
 
     Private Sub Button11_Click(sender As Object, e As EventArgs) Handles Button11.Click '关闭USB
