@@ -25,9 +25,9 @@ Public Class Form1
         ' The host name here comes from a DNS lookup, while rjb and getSoftwareList call
         ' Dns.GetHostName directly.
         Dim MyHost As System.Net.IPHostEntry = System.Net.Dns.GetHostByName(System.Net.Dns.GetHostName)
-        TextBox1.Text = MyHost.HostName.ToString
+        TextBox1.Text = MyHost.HostName
         TextBox7.Text = My.Computer.Info.OSFullName
-        TextBox8.Text = Environment.UserName.ToString
+        TextBox8.Text = Environment.UserName
 
         ' The COM field holds only the Boolean text of whether SerialPort1 is open, such as
         ' "False".
@@ -322,13 +322,13 @@ Public Class Form1
                 If num = 1 Then
                     ' Capacity is in bytes, so dividing twice by 1024 gives MB. Only the first
                     ' four modules are counted.
-                    M1 = mos("Capacity").ToString.ToString() / 1024 / 1024
+                    M1 = mos("Capacity").ToString / 1024 / 1024
                 ElseIf num = 2 Then
-                    M2 = mos("Capacity").ToString.ToString() / 1024 / 1024
+                    M2 = mos("Capacity").ToString / 1024 / 1024
                 ElseIf num = 3 Then
-                    M3 = mos("Capacity").ToString.ToString() / 1024 / 1024
+                    M3 = mos("Capacity").ToString / 1024 / 1024
                 ElseIf num = 4 Then
-                    M4 = mos("Capacity").ToString.ToString() / 1024 / 1024
+                    M4 = mos("Capacity").ToString / 1024 / 1024
                 End If
 
                 size4 = M1 + M2 + M3 + M4
@@ -615,7 +615,7 @@ Public Class Form1
             Label22.Text = "提示：数据库创建成功"
         Catch ex As SqlException
             Label22.Text = "提示：数据库创建失败"
-            MessageBox.Show(ex.Message.ToString())
+            MessageBox.Show(ex.Message)
 
             '创建SQL文件在运行目录  
             Dim strPath As String = Application.StartupPath & "\CreateDataBase.sql"
@@ -673,7 +673,7 @@ Public Class Form1
             Label22.Text = "提示：数据表创建成功"
         Catch ex As SqlException
             Label22.Text = "提示：数据表创建失败"
-            MessageBox.Show(ex.Message.ToString())
+            MessageBox.Show(ex.Message)
             '创建SQL文件
             Dim strPath As String = Application.StartupPath & "\CreateTable.sql"
             If Not File.Exists(strPath) Then
@@ -747,12 +747,12 @@ Public Class Form1
             If CDbl(Label23.Text) = 1 Then
                 Dim strSql As String = "INSERT INTO " & TextBox16.Text & " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14,@p15,@p16,@p17)"
                 cmd = New SqlCommand(strSql, con)
-                AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
+                AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
                 cmd.ExecuteNonQuery()
             ElseIf CDbl(Label23.Text) > 1 Then
                 Dim strSql2 As String = "update " & TextBox16.Text & " set pcnames=@p0,Xt=@p15,PCWORKER=@p1,IP=@p2,CPU=@p3,NC=@p4,XSQ=@p5,YP=@p6,XK=@p7,USB=@p8,CDROM=@p9,MAC=@p10,COM=@p11,Bz=@p12,RQ=@p13 where pcnames=@p14"
                 cmd = New SqlCommand(strSql2, con)
-                AddValues(cmd, TextBox1.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), TextBox1.Text, TextBox7.Text)
+                AddValues(cmd, TextBox1.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), TextBox1.Text, TextBox7.Text)
                 cmd.ExecuteNonQuery()
             End If
 
@@ -975,7 +975,7 @@ Public Class Form1
             ' The argument order must match the YJB column order from Button2 and the export in
             ' Button7: Bm, PCNames, Xt, PCworker, IP, CPU, ZB, NC, XSQ, YP, XK, USB, CDROM, MAC,
             ' COM, Bz, RQ, Bh.
-            AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text.ToString, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
+            AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
             cmd.ExecuteNonQuery()
 
             con.Dispose()
@@ -1087,7 +1087,7 @@ Public Class Form1
         Dim sw2 As StreamWriter = File.AppendText(strPath)
         ' Values are joined into the SQL text with single quotes, each quote in a value doubled.
         ' The file is appended to, so it can hold several runs.
-        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & SqlText(ComboBox1.Text) & "','" & SqlText(TextBox1.Text) & "','" & SqlText(TextBox7.Text) & "','" & SqlText(TextBox8.Text) & "','" & SqlText(TextBox2.Text) & "','" & SqlText(TextBox3.Text.ToString) & "','" & SqlText(TextBox22.Text) & "','" & SqlText(TextBox4.Text) & "','" & SqlText(TextBox5.Text) & "','" & SqlText(TextBox6.Text) & "','" & SqlText(TextBox9.Text) & "','" & SqlText(TextBox10.Text) & "','" & SqlText(TextBox17.Text) & "','" & SqlText(TextBox19.Text) & "','" & SqlText(TextBox20.Text) & "','" & SqlText(TextBox21.Text) & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
+        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & SqlText(ComboBox1.Text) & "','" & SqlText(TextBox1.Text) & "','" & SqlText(TextBox7.Text) & "','" & SqlText(TextBox8.Text) & "','" & SqlText(TextBox2.Text) & "','" & SqlText(TextBox3.Text) & "','" & SqlText(TextBox22.Text) & "','" & SqlText(TextBox4.Text) & "','" & SqlText(TextBox5.Text) & "','" & SqlText(TextBox6.Text) & "','" & SqlText(TextBox9.Text) & "','" & SqlText(TextBox10.Text) & "','" & SqlText(TextBox17.Text) & "','" & SqlText(TextBox19.Text) & "','" & SqlText(TextBox20.Text) & "','" & SqlText(TextBox21.Text) & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
         sw2.WriteLine(ss)
         For i = 0 To DataGridView1.Rows.Count - 1
             Dim ss2 As Object = "insert into " & TextBox15.Text & " VALUES('" & SqlText(DataGridView1.Rows(i).Cells(0).Value) & "','" & System.Net.Dns.GetHostName & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
