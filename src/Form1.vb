@@ -6,9 +6,6 @@ Imports System.Data.SqlClient
 Public Class Form1
     Dim myConn As SqlConnection
     Dim cmdData As SqlCommand
-    Dim myAdpt As SqlDataAdapter
-    Dim myBuilder As SqlCommandBuilder
-    Dim dbSet As DataSet
     Dim passPhrase As String = "CHANGE_ME_PASSPHRASE"
     Dim initVector As String = "PLACEHOLDER_IV16"
     Dim pwdset As Integer
@@ -287,7 +284,6 @@ Public Class Form1
 
     End Sub
     Sub monitor() '获取显示器尺寸函数
-        Dim osQ As New SelectQuery("Win32_DesktopMonitor")
         Dim oSearcher As New ManagementObjectSearcher("select * from Win32_DesktopMonitor")
         Dim oInfo As ManagementObject
         Try
@@ -597,7 +593,6 @@ Public Class Form1
 
     Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click ''创建数据库
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=msdb;User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-        Dim dr As SqlDataReader = Nothing
         Dim con As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
         con = New SqlConnection(cnStr)
@@ -638,7 +633,6 @@ Public Class Form1
 
     Private Sub Button2_Click(sender As Object, e As EventArgs) Handles Button2.Click '创建数据表
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-        Dim dr As SqlDataReader = Nothing
         Dim con As SqlConnection = Nothing
         Dim com As SqlCommand = Nothing
         Dim com2 As SqlCommand = Nothing
@@ -700,7 +694,6 @@ Public Class Form1
         If CDbl(Label23.Text) = 1 Then
             '准备连接字符串  
             Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-            Dim dr As SqlDataReader = Nothing
             Dim con As SqlConnection = Nothing
             Dim cmd As SqlCommand = Nothing
 
@@ -733,7 +726,6 @@ Public Class Form1
         If CBool(Label24.Text) = 0 Or CDbl(Label23.Text) = 1 Then
             '准备连接字符串  
             Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-            Dim dr As SqlDataReader = Nothing
             Dim con As SqlConnection = Nothing
             Dim cmd As SqlCommand = Nothing
             '用SqlConnection生成一个连接实例  
@@ -770,7 +762,6 @@ Public Class Form1
         On Error Resume Next
         '准备连接字符串  
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-        Dim dr As SqlDataReader = Nothing
         Dim con As SqlConnection = Nothing
         Dim cmd As SqlCommand = Nothing
         Dim cmd2 As New SqlCommand
@@ -814,9 +805,8 @@ Public Class Form1
     Sub GetInspectionNumber() '更新获取编号
         Dim ucon As SqlConnection = Nothing
         Try
-            Dim strCnn As String, Com As New SqlCommand, Cmd As SqlCommand = Nothing
-            Dim MyDa As New SqlDataAdapter, Dr As SqlDataReader, myTable As New DataTable
-            Dim strSql, strSql1 As String
+            Dim strCnn As String, Com As New SqlCommand
+            Dim Dr As SqlDataReader
             strCnn = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
             ucon = New SqlConnection(strCnn)
             ucon.Open()
@@ -825,7 +815,6 @@ Public Class Form1
             ' below.
             Com.CommandText = "select  max(bh) as bh from " & TextBox23.Text & ""
             Com.Connection = ucon
-            MyDa.SelectCommand = Com
 
             Dr = Com.ExecuteReader()
             Dr.Read()
@@ -873,7 +862,6 @@ Public Class Form1
 
             '准备连接字符串  
             Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-            Dim dr As SqlDataReader = Nothing
             Dim con As SqlConnection = Nothing
             Dim cmd As SqlCommand = Nothing
 
@@ -949,8 +937,7 @@ Public Class Form1
 
     Sub yjb() '硬件数据
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
-        Dim dr As SqlDataReader = Nothing        '建立与数据库连接.
-        Dim con As SqlConnection = Nothing
+        Dim con As SqlConnection = Nothing        '建立与数据库连接.
         Dim cmd As SqlCommand = Nothing
 
 

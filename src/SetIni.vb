@@ -5,11 +5,10 @@ Public Class SetIni
     Public Shared Function GetINI(ByVal Section As String, ByVal AppName As String, ByVal lpDefault As String, ByVal FileName As String) As String
         '增加函数参数lpDefault，用于读取值为空时，读其默认值
         Dim strTemp As String
-        Dim intLength As Integer
         ' 256-character buffer; the API writes at most 255 characters plus a terminating null, so
         ' longer values come back truncated.
         strTemp = LSet(strTemp, 256)
-        intLength = GetPrivateProfileString(Section, AppName, lpDefault, strTemp, Len(strTemp), FileName)
+        GetPrivateProfileString(Section, AppName, lpDefault, strTemp, Len(strTemp), FileName)
         ' Keep only the text before the first null that the API writes.
         GetINI = Left(strTemp, InStr(strTemp, vbNullChar) - 1)
     End Function
