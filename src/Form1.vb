@@ -739,7 +739,7 @@ Public Class Form1
             If CDbl(Label23.Text) = 1 Then
                 Dim strSql As String = "INSERT INTO " & TextBox16.Text & " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14,@p15,@p16,@p17)"
                 cmd = New SqlCommand(strSql, con)
-                AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
+                AddValues(cmd, HardwareRow())
                 cmd.ExecuteNonQuery()
             ElseIf CDbl(Label23.Text) > 1 Then
                 Dim strSql2 As String = "update " & TextBox16.Text & " set pcnames=@p0,Xt=@p15,PCWORKER=@p1,IP=@p2,CPU=@p3,NC=@p4,XSQ=@p5,YP=@p6,XK=@p7,USB=@p8,CDROM=@p9,MAC=@p10,COM=@p11,Bz=@p12,RQ=@p13 where pcnames=@p14"
@@ -900,6 +900,13 @@ Public Class Form1
         Return Replace(value & "", "'", "''")
     End Function
 
+    ' The values of this host's YJB row, in the column order from Button2: Bm, PCNames, Xt,
+    ' PCworker, IP, CPU, ZB, NC, XSQ, YP, XK, USB, CDROM, MAC, COM, Bz, RQ, Bh. The start-up
+    ' upload, yjb and the export in Button7 all write this row.
+    Private Function HardwareRow() As Object()
+        Return {ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh}
+    End Function
+
     Sub rjb() '软件 日期
 
         Dim cnStr As String = "Data Source=" & TextBox11.Text & ";Initial Catalog=" & TextBox14.Text & ";User Id=" & TextBox12.Text & ";Password=" & TextBox13.Text & ";"
@@ -959,10 +966,7 @@ Public Class Form1
             '后新增
             Dim strSql As String = "INSERT INTO " & TextBox16.Text & " VALUES(@p0,@p1,@p2,@p3,@p4,@p5,@p6,@p7,@p8,@p9,@p10,@p11,@p12,@p13,@p14,@p15,@p16,@p17)"
             cmd = New SqlCommand(strSql, con)
-            ' The argument order must match the YJB column order from Button2 and the export in
-            ' Button7: Bm, PCNames, Xt, PCworker, IP, CPU, ZB, NC, XSQ, YP, XK, USB, CDROM, MAC,
-            ' COM, Bz, RQ, Bh.
-            AddValues(cmd, ComboBox1.Text, TextBox1.Text, TextBox7.Text, TextBox8.Text, TextBox2.Text, TextBox3.Text, TextBox22.Text, TextBox4.Text, TextBox5.Text, TextBox6.Text, TextBox9.Text, TextBox10.Text, TextBox17.Text, TextBox19.Text, TextBox20.Text, TextBox21.Text, Format(Now, "yyyy-MM-dd"), bh)
+            AddValues(cmd, HardwareRow())
             cmd.ExecuteNonQuery()
 
             con.Dispose()
@@ -1074,7 +1078,7 @@ Public Class Form1
         Dim sw2 As StreamWriter = File.AppendText(strPath)
         ' Values are joined into the SQL text with single quotes, each quote in a value doubled.
         ' The file is appended to, so it can hold several runs.
-        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & SqlText(ComboBox1.Text) & "','" & SqlText(TextBox1.Text) & "','" & SqlText(TextBox7.Text) & "','" & SqlText(TextBox8.Text) & "','" & SqlText(TextBox2.Text) & "','" & SqlText(TextBox3.Text) & "','" & SqlText(TextBox22.Text) & "','" & SqlText(TextBox4.Text) & "','" & SqlText(TextBox5.Text) & "','" & SqlText(TextBox6.Text) & "','" & SqlText(TextBox9.Text) & "','" & SqlText(TextBox10.Text) & "','" & SqlText(TextBox17.Text) & "','" & SqlText(TextBox19.Text) & "','" & SqlText(TextBox20.Text) & "','" & SqlText(TextBox21.Text) & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
+        Dim ss As String = "INSERT INTO " & TextBox16.Text & " VALUES('" & String.Join("','", HardwareRow().Select(AddressOf SqlText)) & "')"
         sw2.WriteLine(ss)
         For i = 0 To DataGridView1.Rows.Count - 1
             Dim ss2 As Object = "insert into " & TextBox15.Text & " VALUES('" & SqlText(DataGridView1.Rows(i).Cells(0).Value) & "','" & System.Net.Dns.GetHostName & "','" & Format(Now, "yyyy-MM-dd") & "','" & bh & "')"
